@@ -56,7 +56,7 @@ Public Class l33t
     End Structure
 
     ''' <summary>
-    ''' Slot 0 stays empty with no regex, so l33tize skips it.
+    ''' Slot 0 starts empty with no regex; init sorts it in among the rules and l33tize skips it.
     ''' </summary>
     Dim rule(0) As l33tRuleDescriptor
 
@@ -237,10 +237,11 @@ Public Class l33t
 
     Private Sub LoadRules()
         Dim rulez As XmlSerializer
-        Dim readStream As System.IO.Stream = System.IO.File.Open("l33trules.xml", IO.FileMode.Open)
-        rulez = New XmlSerializer(GetType(l33tRuleDescriptor()))
-        rule = CType(rulez.Deserialize(readStream), l33tRuleDescriptor())
-        readStream.Close()
+        ' Using closes the file also when Deserialize fails, so SaveRules can rewrite it.
+        Using readStream As System.IO.Stream = System.IO.File.Open("l33trules.xml", IO.FileMode.Open)
+            rulez = New XmlSerializer(GetType(l33tRuleDescriptor()))
+            rule = CType(rulez.Deserialize(readStream), l33tRuleDescriptor())
+        End Using
         For i = 0 To rule.Length - 1
             If rule(i).orig Is Nothing Or rule(i).orig = "" Then
                 rule(i).priority = -1
@@ -272,7 +273,7 @@ Public Class l33t
         ' "dogs" ends as "dogs " for the "s " rule.
         tmp = Space(10) & LCase(inp) & Space(10)
 
-        For i = 1 To rule.Length - 2
+        For i = 0 To rule.Length - 2
             If rule(i).level <= level And rule(i).origregexp IsNot Nothing Then
                 m = rule(i).origregexp.Match(tmp)
                 While m.Success
@@ -320,6 +321,8 @@ Public Class l33t
     Dim inited As Boolean = False
 
     Private Sub l33tform_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Mono's TextBox has a default ContextMenu that would win over the l33tness ContextMenuStrip.
+        output.ContextMenu = Nothing
         init()
         input.Text = "multi-level english-2-leet-translator"
     End Sub
