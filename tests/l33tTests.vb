@@ -79,12 +79,13 @@ Public Class l33tTests
             output.SelectionLength = 0
             click()
             Assert.Equal(output.Text, Clipboard.GetText())
+            Dim part = output.Text.Substring(0, 3)
             output.Select(0, 3)
             click()
-            Assert.Equal(output.Text.Substring(0, 3), Clipboard.GetText())
+            Assert.Equal(part, Clipboard.GetText())
             Box(form, "input").Text = ""
             click()
-            Assert.Equal(form.leet(Sample, 3).ToString.Substring(0, 3), Clipboard.GetText())
+            Assert.Equal(part, Clipboard.GetText())
         End Using
     End Sub
 
