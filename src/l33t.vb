@@ -284,11 +284,16 @@ Public Class l33t
                     ' With 4 substitutes, Rnd*3 rounds to 0..3, and CInt rounding makes 0 and 3
                     ' half as likely.
                     r = CInt(Rnd() * (rule(i).subst.Length - 1))
-                    If Rnd() < rule(i).prob Then tmp = Mid(tmp, 1, m.Index) & rule(i).subst(r) & Mid(tmp, m.Index + m.Length + 1)
-                    ' For a one-character pattern the search resumes past the inserted text, e.g.
-                    ' "!" to "!!!" resumes at m.Index+3, so the rule cannot keep expanding its own
-                    ' output.
-                    m = rule(i).origregexp.Match(tmp, m.Index + Len(rule(i).subst(r)) - m.Length + 1)
+                    If Rnd() < rule(i).prob Then
+                        tmp = Mid(tmp, 1, m.Index) & rule(i).subst(r) & Mid(tmp, m.Index + m.Length + 1)
+                        ' For a one-character pattern the search resumes past the inserted text, e.g.
+                        ' "!" to "!!!" resumes at m.Index+3, so the rule cannot keep expanding its own
+                        ' output.
+                        m = rule(i).origregexp.Match(tmp, m.Index + Len(rule(i).subst(r)) - m.Length + 1)
+                    Else
+                        ' The match is left as it is, so the search goes on right after it.
+                        m = m.NextMatch()
+                    End If
                 End While
             End If
         Next
