@@ -388,8 +388,7 @@ Public Class l33t
     Public Function leet(ByVal text As String, ByVal l33tlevel As Integer)
         ' Builds the rules on first call, since the form's Load may not have run.
         If Not inited Then init()
-        Dim result = l33tize(text, l33tlevel)
-        Return result
+        Return l33tize(text, l33tlevel)
     End Function
 
 End Class
